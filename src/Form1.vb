@@ -4,7 +4,7 @@ Imports System.Net
 Public Class Form1
     'Application Properties
     Private ver As String = "1.03b"
-    Private hl7Dir As String = "C:\._-hlTmp7"
+    Private hl7Dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "._-hlTmp7")
     Private csSheet As String = "body: { padding: 0px; margin: 0px; background-color: white; font-family: verdana; font-size: 11px; color: black; }" & _
         "table { width: 96%; border: 1px, solid, black; }" & _
         "th { font-family: arial; font-size: 14px; letter-spacing: 1px; text-align: left; color: white; background-color: gray; padding-left: 4px; padding-right: 4px; padding-top: 2px; padding-bottom: 2px; }" & _
@@ -238,7 +238,6 @@ Public Class Form1
         If My.Computer.FileSystem.DirectoryExists(hl7Dir) Then
             My.Computer.FileSystem.DeleteDirectory(hl7Dir, UIOption.OnlyErrorDialogs, RecycleOption.DeletePermanently)
         End If
-        Application.Exit()
     End Sub
 
     Private Sub HelpToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripMenuItem1.Click
