@@ -104,7 +104,7 @@ Public Class Form1
             ReDim strArr_(segUbound)
             For seg_ck = segLbound To segUbound
                 If lineArr(seg_ck) = Nothing Then
-                    Exit For
+                    Continue For
                 End If
                 strArr_(seg_ck) = "_-hC_" & lineArr(seg_ck) & CStr(seg_ck)
             Next seg_ck
@@ -113,7 +113,7 @@ Public Class Form1
             ReDim strArr_2(segUbound)
             For seg_ck = segLbound To segUbound
                 If lineArr(seg_ck) = Nothing Then
-                    Exit For
+                    Continue For
                 End If
                 strArr_2(seg_ck) = "<li><a href=""" & WebUtility.HtmlEncode(hl7Dir & "\" & strArr_(seg_ck) & ".tmp") & """>" & WebUtility.HtmlEncode(lineArr(seg_ck)) & "</a></li> &nbsp; "
             Next seg_ck
@@ -122,6 +122,9 @@ Public Class Form1
 
             'Process the file
             For t1 = segLbound To segUbound
+                If lineArr(t1) = Nothing Then
+                    Continue For
+                End If
                 'Set variables
                 Dim tArr() As String = Split(segArr(t1), "|") 'temp var
 

@@ -65,11 +65,12 @@ Public Class Form1Tests
     Public Sub OpenWritesOnePagePerSegmentAndReplacesTheLastFile()
         Dim first = Path.GetTempFileName(), second = Path.GetTempFileName()
         File.WriteAllText(first, "MSH|^~\&|App|Fac|RApp|RFac|20260101||ADT^A01|MSG0001|P|2.5" & vbCrLf &
-                                 "PID|1||12345||Doe^John <x> & y" & vbCrLf & "PV1|1|I" & vbCrLf)
+                                 "PID|1||12345||Doe^John <x> & y" & vbCrLf & vbCrLf & "PV1|1|I" & vbCrLf)
         File.WriteAllText(second, "MSH|^~\&|App2" & vbCrLf & "EVN|A01" & vbCrLf)
         Using form = ShowForm()
             Open(form, first)
-            Dim pages = {"_-hC_MSH0.tmp", "_-hC_PID1.tmp", "_-hC_PV12.tmp"}
+            Dim pages = {"_-hC_MSH0.tmp", "_-hC_PID1.tmp", "_-hC_PV13.tmp"} ' the blank line gets no page
+            Assert.Equal(pages, Directory.GetFiles(tempDir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
             Assert.Contains("<tr bgcolor=""#E1E1E1""><td>10</td><td>MSG0001</td></tr>", Page(pages(0)))
             Assert.Contains("<td>2</td><td>^~\&amp;</td>", Page(pages(0)))
             Assert.Contains("<td>1</td><td>1</td>", Page(pages(1)))
