@@ -236,7 +236,7 @@ Public Class Form1
         intResponse = MsgBox(myMessage, myIcon, myTitle)
     End Sub
 
-    Private Sub Form1_UnLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.FormClosing
+    Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.FormClosing
         'Delete the temporary directory (if already exists)
         If My.Computer.FileSystem.DirectoryExists(hl7Dir) Then
             My.Computer.FileSystem.DeleteDirectory(hl7Dir, UIOption.OnlyErrorDialogs, RecycleOption.DeletePermanently)
