@@ -62,12 +62,12 @@ Public Class Form1
 
             Dim seg_ck As Integer
             Dim strPrv() As String
-            Dim tmpFld As String
-            Dim tmpSegFle As String
+            Dim rowColour As String
+            Dim fileIndex As String
             Dim lineArr() As String
             Dim segArr() As String
-            Dim strArr_() As String
-            Dim strArr_2() As String
+            Dim segFiles() As String
+            Dim segLinks() As String
             Dim segUbound As Integer
             Dim segLbound As Integer
             Dim fldUbound As Integer
@@ -101,24 +101,24 @@ Public Class Form1
 
 
             'Give each line a random name
-            ReDim strArr_(segUbound)
+            ReDim segFiles(segUbound)
             For seg_ck = segLbound To segUbound
                 If lineArr(seg_ck) = Nothing Then
                     Continue For
                 End If
-                strArr_(seg_ck) = "_-hC_" & lineArr(seg_ck) & CStr(seg_ck)
+                segFiles(seg_ck) = "_-hC_" & lineArr(seg_ck) & CStr(seg_ck)
             Next seg_ck
 
             'Setup a file index
-            ReDim strArr_2(segUbound)
+            ReDim segLinks(segUbound)
             For seg_ck = segLbound To segUbound
                 If lineArr(seg_ck) = Nothing Then
                     Continue For
                 End If
-                strArr_2(seg_ck) = "<li><a href=""" & WebUtility.HtmlEncode(hl7Dir & "\" & strArr_(seg_ck) & ".tmp") & """>" & WebUtility.HtmlEncode(lineArr(seg_ck)) & "</a></li> &nbsp; "
+                segLinks(seg_ck) = "<li><a href=""" & WebUtility.HtmlEncode(hl7Dir & "\" & segFiles(seg_ck) & ".tmp") & """>" & WebUtility.HtmlEncode(lineArr(seg_ck)) & "</a></li> &nbsp; "
             Next seg_ck
-            tmpSegFle = Join(strArr_2, " ")
-            tmpFld = ""
+            fileIndex = Join(segLinks, " ")
+            rowColour = ""
 
             'Process the file
             For t1 = segLbound To segUbound
@@ -129,20 +129,20 @@ Public Class Form1
                 Dim tArr() As String = Split(segArr(t1), "|") 'temp var
 
                 'Need to output a tmp file for each segment
-                My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & strArr_(t1) & ".tmp", "<html><head><title></title></head>" & _
+                My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & segFiles(t1) & ".tmp", "<html><head><title></title></head>" & _
                                                     "<style>" & csSheet & "</style>" & _
                                                     "<body>" & _
                                                     "<div align=""center"">" & _
                                                     "<ul>" & _
                                                     vbCrLf, True)
 
-                My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & strArr_(t1) & ".tmp", tmpSegFle & vbCrLf, True)
+                My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & segFiles(t1) & ".tmp", fileIndex & vbCrLf, True)
 
                 'Open the output tmp file and write to it (need to continously append as large loop)
-                My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & strArr_(t1) & ".tmp", "</ul><h2>" & WebUtility.HtmlEncode(tArr(0)) & " Segment</h2>" & vbCrLf, True)
+                My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & segFiles(t1) & ".tmp", "</ul><h2>" & WebUtility.HtmlEncode(tArr(0)) & " Segment</h2>" & vbCrLf, True)
 
                 'Set up a table structure for the fields
-                My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & strArr_(t1) & ".tmp", "<table bgcolor=""#C2C2C2"" cellspacing=""1"" cellspacing=""2"">" & _
+                My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & segFiles(t1) & ".tmp", "<table bgcolor=""#C2C2C2"" cellspacing=""1"" cellspacing=""2"">" & _
                                                     "<tr>" & _
                                                     "<th width=""60""><b>Field</b></th>" & _
                                                     "<th><b>Message</b></th>" & _
@@ -161,18 +161,18 @@ Public Class Form1
 
                     'Process 
                     For fld_ck = fldLbound To fldUbound
-                        If tmpFld = "#FFFFFF" Then
-                            tmpFld = "#E1E1E1"
+                        If rowColour = "#FFFFFF" Then
+                            rowColour = "#E1E1E1"
                         Else
-                            tmpFld = "#FFFFFF"
+                            rowColour = "#FFFFFF"
                         End If
                         'write to the table (append)
-                        My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & strArr_(t1) & ".tmp", "<tr bgcolor=""" &
-                                                                tmpFld & """><td>" & (fld_ck + 1) & "</td><td>" & WebUtility.HtmlEncode(tArr(fld_ck)) & "</td></tr>" & vbCrLf, True)
+                        My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & segFiles(t1) & ".tmp", "<tr bgcolor=""" &
+                                                                rowColour & """><td>" & (fld_ck + 1) & "</td><td>" & WebUtility.HtmlEncode(tArr(fld_ck)) & "</td></tr>" & vbCrLf, True)
                     Next fld_ck
 
                     'Close table
-                    My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & strArr_(t1) & ".tmp", "</table></div>", True)
+                    My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & segFiles(t1) & ".tmp", "</table></div>", True)
                 Else
                     'Process ALL other Segments
                     'Get a start point - MSH-1 is always field separator, others only use
@@ -182,31 +182,31 @@ Public Class Form1
 
                     'Process
                     For fld_ck = fldLbound To fldUbound
-                        If tmpFld = "#FFFFFF" Then
-                            tmpFld = "#E1E1E1"
+                        If rowColour = "#FFFFFF" Then
+                            rowColour = "#E1E1E1"
                         Else
-                            tmpFld = "#FFFFFF"
+                            rowColour = "#FFFFFF"
                         End If
                         'write to the table (append)
-                        My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & strArr_(t1) & ".tmp", "<tr bgcolor=""" &
-                                                                tmpFld & """><td>" & fld_ck & "</td><td>" & WebUtility.HtmlEncode(tArr(fld_ck)) & "</td></tr>" & vbCrLf, True)
+                        My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & segFiles(t1) & ".tmp", "<tr bgcolor=""" &
+                                                                rowColour & """><td>" & fld_ck & "</td><td>" & WebUtility.HtmlEncode(tArr(fld_ck)) & "</td></tr>" & vbCrLf, True)
                     Next fld_ck
 
                     'Close table
-                    My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & strArr_(t1) & ".tmp", "</table></div>", True)
+                    My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & segFiles(t1) & ".tmp", "</table></div>", True)
                 End If
 
                 'Tidy up the file and close the HTML
-                My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & strArr_(t1) & ".tmp", "<p>&nbsp;</p></body></html>" & vbCrLf, True)
+                My.Computer.FileSystem.WriteAllText(hl7Dir & "\" & segFiles(t1) & ".tmp", "<p>&nbsp;</p></body></html>" & vbCrLf, True)
 
                 'Blank the Table colour
-                tmpFld = Nothing
+                rowColour = Nothing
             Next t1
 
             'Blank the Segment colour
             tmpSeg = ""
 
-            WebBrowser1.Navigate(hl7Dir & "\" & strArr_(0) & ".tmp")
+            WebBrowser1.Navigate(hl7Dir & "\" & segFiles(0) & ".tmp")
         End If
     End Sub
 
