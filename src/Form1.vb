@@ -51,11 +51,9 @@ Public Class Form1
 
             'Setup variables
             Dim tmpHL7 As String = hlSTG 'set a tmp variable for reuseability
-            Dim tmpSeg As String 'set a temp variable for later
 
             tmpHL7 = Replace(tmpHL7, vbLf, "") 'remove all of the silly line feeds
             Dim tmpLines As String() = Split(tmpHL7, vbCr, -1, CompareMethod.Text) 'Split the segments into an array
-            Dim seg As Integer 'set a numerical index for the segments
 
             Dim t1 As Integer 'set a variable for counting
             Dim fld_ck As Integer 'set a variable for counting
@@ -80,9 +78,6 @@ Public Class Form1
             segUbound = UBound(tmpLines)
             ReDim lineArr(segUbound)
             ReDim segArr(segUbound)
-
-            'Define msg variable
-            seg = 0
 
             'Assign values to arrays
             For seg_ck = segLbound To segUbound
@@ -202,9 +197,6 @@ Public Class Form1
                 'Blank the Table colour
                 rowColour = Nothing
             Next t1
-
-            'Blank the Segment colour
-            tmpSeg = ""
 
             WebBrowser1.Navigate(hl7Dir & "\" & segFiles(0) & ".tmp")
         End If
